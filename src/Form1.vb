@@ -299,6 +299,7 @@ SkipNext:
     End Sub
 
     Public Sub importSetup(ByVal localMessage As String, ByVal fileType As String)
+        validFile = False
         temp = 7
         temp = (MsgBox(localMessage & vbCr & vbCr & "Are you sure you want to proceed?", vbYesNo, "PocketFMS Settings Manager"))
         ' MsgBox returns 7 (vbNo) when No is chosen.
