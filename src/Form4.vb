@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class Form4
 
-    Private stylesFoldername As String = My.Application.Info.DirectoryPath & "\ChartStyles\"
+    Private stylesFoldername As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ChartStyles\")
 
     Private Sub Form4_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         For Each styleFilename As String In My.Computer.FileSystem.GetFiles(stylesFoldername, FileIO.SearchOption.SearchTopLevelOnly, "*.reg")
