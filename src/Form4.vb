@@ -22,10 +22,11 @@ Public Class Form4
     End Sub
 
     Public Sub installStyle(ByVal styleName As String)
+        Dim styleFilename As String = stylesFoldername & styleName & ".reg"
         ' The main window's importKey writes under the settings path that its Load chose.
-        Form1.importKey("AirspaceClassColors", stylesFoldername & styleName & ".reg")
-        Form1.importKey("AirspaceSuasColors", stylesFoldername & styleName & ".reg")
-        Form1.importKey("AirspaceTypeColors", stylesFoldername & styleName & ".reg")
+        Form1.importKey("AirspaceClassColors", styleFilename)
+        Form1.importKey("AirspaceSuasColors", styleFilename)
+        Form1.importKey("AirspaceTypeColors", styleFilename)
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
