@@ -197,13 +197,13 @@ Public Class Form1
                 Do Until Len(lineStr) = 0 Or lineStr Is Nothing Or (Microsoft.VisualBasic.Left(lineStr, 1) = "[" And Microsoft.VisualBasic.Right(lineStr, 1) = "]")
                     ' A value that regedit wrapped over several lines ending in "\" is dropped
                     ' whole: the inner loop stops on its last line, and the extra read moves past
-                    ' that line too.
-                    If Microsoft.VisualBasic.Right(lineStr, 1) = "\" Then
+                    ' that line too. The outer loop drops the next value too if it is also wrapped.
+                    Do While Microsoft.VisualBasic.Right(lineStr, 1) = "\"
                         Do Until Not (Microsoft.VisualBasic.Right(lineStr, 1) = "\")
                             lineStr = tempReader.ReadLine()
                         Loop
                         lineStr = tempReader.ReadLine()
-                    End If
+                    Loop
                     If Not (Len(lineStr) = 0) And Not (lineStr Is Nothing) And (Not (Microsoft.VisualBasic.Left(lineStr, 1) = "[") And Not (Microsoft.VisualBasic.Right(lineStr, 1) = "]")) Then
                         ' The name is compared with its quotes, ignoring case. Any value named
                         ' below is left out of the export file.
