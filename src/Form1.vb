@@ -269,11 +269,14 @@ SkipNext:
         Do
             lineStr = settingsReader.ReadLine()
         Loop Until lineStr Is Nothing Or UCase(Microsoft.VisualBasic.Right(lineStr, Len(keyStr))) = keyStr
-        If lineStr Is Nothing Then Exit Sub
+        If lineStr Is Nothing Then
+            settingsReader.Close()
+            Exit Sub
+        End If
 
         ' Values go under this computer's settings path, whether or not this copy is the stick
         ' version. The key path in the file's section header is only used to find the section.
-        regKey = My.Computer.Registry.CurrentUser.OpenSubKey(keyPath, True)
+        regKey = My.Computer.Registry.CurrentUser.CreateSubKey(keyPath)
         lineStr = settingsReader.ReadLine()
         Do Until lineStr Is Nothing Or lineStr = "" Or (Microsoft.VisualBasic.Left(lineStr, 1) = "[" And Microsoft.VisualBasic.Right(lineStr, 1) = "]")
             ' The value name is the text between the first two quotes, e.g. Color1 from
@@ -288,8 +291,9 @@ SkipNext:
                 keyValue = Convert.ToInt32(keyValueStr, 16)
             Else
                 ' This strips the leading =" and the closing quote. For "Name"="abc", "=" is at 7
-                ' and Len is 12, so Mid(9, 3) gives abc.
-                keyValue = Mid(lineStr, InStr(1, lineStr, "=") + 2, Len(lineStr) - InStr(1, lineStr, "=") - 2)
+                ' and Len is 12, so Mid(9, 3) gives abc. The file writes \ as \\ and " as \", which
+                ' the two Replace calls undo.
+                keyValue = Replace(Replace(Mid(lineStr, InStr(1, lineStr, "=") + 2, Len(lineStr) - InStr(1, lineStr, "=") - 2), "\\", "\"), "\""", """")
             End If
             regKey.SetValue(keyValueName, keyValue)
             lineStr = settingsReader.ReadLine()

@@ -68,13 +68,14 @@ Public Class SettingsManagerTests
 
     <Fact>
     Public Sub ImportSetsTheNamedSectionOnly()
-        section("WxColors", "Color1", 1)
+        ' The section is made by the import.
+        Registry.CurrentUser.DeleteSubKeyTree("Software\WAD\PocketFMS\WxColors", False)
         section("ObjectColors", "Color1", 7)
         section("GPS", "Port", "COM3")
         Dim main As Form1 = loaded(New Form1, root)
         Dim importFilename As String = main.settingsFoldername & "import.reg"
         IO.File.WriteAllText(importFilename, "Windows Registry Editor Version 5.00" & vbCrLf & vbCrLf _
-            & "[HKEY_CURRENT_USER\Software\WAD\PocketFMS\WxColors]" & vbCrLf & """Color1""=dword:0000ff00" & vbCrLf & """Color2""=dword:ffffffff" & vbCrLf & """Name""=""abc""" & vbCrLf _
+            & "[HKEY_CURRENT_USER\Software\WAD\PocketFMS\WxColors]" & vbCrLf & """Color1""=dword:0000ff00" & vbCrLf & """Color2""=dword:ffffffff" & vbCrLf & """Name""=""C:\\Wx \""abc\""""" & vbCrLf _
             & "[HKEY_CURRENT_USER\Software\WAD\PocketFMS\ObjectColors]" & vbCrLf & """Color1""=dword:00000009" & vbCrLf)
         main.importKey("WxColors", importFilename)
         main.importKey("GPS", importFilename)
@@ -82,9 +83,19 @@ Public Class SettingsManagerTests
         Assert.Equal(65280, wxColors.GetValue("Color1"))
         Assert.Equal(RegistryValueKind.DWord, wxColors.GetValueKind("Color1"))
         Assert.Equal(-1, wxColors.GetValue("Color2"))
-        Assert.Equal("abc", wxColors.GetValue("Name"))
+        Assert.Equal("C:\Wx ""abc""", wxColors.GetValue("Name"))
         Assert.Equal(7, Registry.CurrentUser.OpenSubKey("Software\WAD\PocketFMS\ObjectColors").GetValue("Color1"))
         Assert.Equal("COM3", Registry.CurrentUser.OpenSubKey("Software\WAD\PocketFMS\GPS").GetValue("Port"))
+        ' After that import, a second one that is cancelled picks no file: the timer closes the
+        ' question and then the file dialog, as their close boxes do.
+        main.validFile = True
+        Dim closer As New Windows.Forms.Timer With {.Interval = 300}
+        Dim forms As Windows.Forms.FormCollection = Windows.Forms.Application.OpenForms
+        AddHandler closer.Tick, Sub() If TypeOf forms(forms.Count - 1) IsNot Form1 Then forms(forms.Count - 1).Close()
+        closer.Start()
+        main.importSetup("Test", "Export")
+        closer.Stop()
+        Assert.False(main.validFile)
     End Sub
 
     <Fact>
