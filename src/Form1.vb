@@ -304,10 +304,9 @@ SkipNext:
 
     Public Sub importSetup(ByVal localMessage As String, ByVal fileType As String)
         validFile = False
-        temp = 7
-        temp = (MsgBox(localMessage & vbCr & vbCr & "Are you sure you want to proceed?", vbYesNo, "PocketFMS Settings Manager"))
-        ' MsgBox returns 7 (vbNo) when No is chosen.
-        If temp = 7 Then
+        temp = vbNo
+        temp = MsgBox(localMessage & vbCr & vbCr & "Are you sure you want to proceed?", vbYesNo, "PocketFMS Settings Manager")
+        If temp = vbNo Then
             ' Restore NOT desired
             validFile = False
             Exit Sub
